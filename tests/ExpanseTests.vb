@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 Imports System.Data.Common
 Imports System.Data.Linq
 Imports System.IO
